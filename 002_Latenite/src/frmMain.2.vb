@@ -1,0 +1,5 @@
+Imports System.Windows.Forms
+Partial Public Class frmMain
+    Inherits System.Windows.Forms.Form
+
+End Class
