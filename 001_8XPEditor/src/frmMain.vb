@@ -253,13 +253,13 @@ Public Class frmMain
             FileGet(1, tempByte)
             lsb = CInt(tempByte)
 
-            ' The first size byte is the low-order one. For example, bytes 44 and 1 give 44 + 1 *
-            ' 256 = 300.
-            curFileSize = msb + (lsb * 256)
+            ' The first size byte is the low-order one, and the var length counts the 2-byte
+            ' program length field too. For example, bytes 46 and 1 give 46 + 1 * 256 - 2 = 300.
+            curFileSize = msb + (lsb * 256) - 2
 
             For counter = 1 To 2 : FileGet(1, tempByte) : Next
 
-            ReDim Preserve curFileData(curFileSize)
+            ReDim Preserve curFileData(curFileSize - 1)
 
             For counter = 0 To curFileSize - 1
                 FileGet(1, tempByte)
@@ -389,7 +389,7 @@ Public Class frmMain
     End Sub
 
     ' Draw an icon onto the picture box
-    Private Sub picProgIcon_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs)
+    Private Sub picProgIcon_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles picProgIcon.Paint
 
         redrawIcon()
 
@@ -447,7 +447,7 @@ Public Class frmMain
     End Sub
 
     ' Allow the user to paint on the icon
-    Private Sub picProgIcon_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub picProgIcon_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picProgIcon.MouseMove
 
         ' Cells are 8 pixels apart. CInt rounds, so e.X = 13 gives (13 - 2) / 8 = 1.375, which
         ' becomes cell 1.
@@ -476,7 +476,7 @@ Public Class frmMain
     End Sub
 
     ' Mouse click
-    Private Sub picProgIcon_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub picProgIcon_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picProgIcon.MouseDown
 
         picProgIcon_MouseMove(sender, e)
 
@@ -612,7 +612,7 @@ Public Class frmMain
     End Sub
 
     ' Lock File
-    Private Sub ckLocked_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ckLocked_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ckLocked.CheckedChanged
 
         If ckLocked.Checked = True Then
 
@@ -627,7 +627,7 @@ Public Class frmMain
     End Sub
 
     ' Change Prog Caption
-    Private Sub txtProgCap_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtProgCap_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtProgCap.TextChanged
 
         ' Get the shell offset
         Dim shellOffset As Integer

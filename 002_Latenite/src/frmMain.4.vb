@@ -71,6 +71,7 @@ Partial Public Class frmMain
     Private Sub mnuFileNewBlankFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFileNewBlankFile.Click
         Dim srcPage As New sourcePage(tcTextToEdit, Me)
         tcTextToEdit.TabPages.Add(srcPage)
+        tcTextToEdit.SelectedTab = srcPage
     End Sub
 
 
@@ -94,7 +95,7 @@ Partial Public Class frmMain
                 For i = LBound(openFile.FileNames) To UBound(openFile.FileNames)
                     'each pass through the loop, we are dealing with a different file name
                     'the value of the current iteration of the loop is stored in i
-                    Dim tp As Long
+                    Dim tp As Integer
                     Dim alreadyOpen As Boolean = False
                     'loop though all tabs to check for duplicate file 
                     For tp = 0 To tcTextToEdit.TabPages.Count - 1
@@ -287,7 +288,7 @@ Partial Public Class frmMain
 
     End Sub
     Private Sub lvErrors_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lvErrors.SelectedIndexChanged
-        Dim i As Long
+        Dim i As Integer
         Dim isOpen As Boolean
         If lvErrors.SelectedItems.Count = 1 Then
             Dim strFileName As String
@@ -366,7 +367,7 @@ Partial Public Class frmMain
         ' Settings are saved before tabs close; each close sits in its own Try so one failing tab
         ' does not stop the rest.
         saveSettings()
-        Dim tp As Long
+        Dim tp As Integer
         For tp = 0 To tcTextToEdit.TabPages.Count - 1
             Try
                 Dim activePage As sourcePage = tcTextToEdit.TabPages(tp)
@@ -535,7 +536,7 @@ Partial Public Class frmMain
     End Sub
 
     Public Sub updateAllPages()
-        Dim tp As Long
+        Dim tp As Integer
         ' Applies font and colours to every open tab.
         For tp = 0 To tcTextToEdit.TabPages.Count - 1
             Dim activePage As sourcePage = tcTextToEdit.TabPages(tp)
@@ -563,7 +564,7 @@ Partial Public Class frmMain
         ' Rebuilds first so the scan sees the current scripts; only the first checked item in menu
         ' order is clicked.
         reshortcutMenus()
-        Dim i As Long
+        Dim i As Integer
         'note - the last two menu items are always not build buttons
         For i = 0 To mnuCompile.MenuItems.Count - 1
             If (mnuCompile.MenuItems(i).Checked) Then

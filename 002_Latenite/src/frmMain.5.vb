@@ -145,7 +145,7 @@ Partial Public Class frmMain
                 Else
                     Dim baseLoc As String
                     baseLoc = ""
-                    Dim basePath() As String = activeFile.fileName.Split("\")
+                    Dim basePath() As String = activeFile.fileName.Split("\"c, "/"c)
                     Dim pathCounter As Long
                     For pathCounter = LBound(basePath) To UBound(basePath) - 1
                         baseLoc &= basePath(pathCounter) & "\"
@@ -305,7 +305,7 @@ Partial Public Class frmMain
                 Exit Sub
             End If
 
-            Dim basePath() As String = activeFile.fileName.Split("\")
+            Dim basePath() As String = activeFile.fileName.Split("\"c, "/"c)
             Dim pathCounter As Integer
             Dim baseLoc As String = ""
             For pathCounter = 0 To UBound(basePath) - 1
@@ -382,7 +382,7 @@ Partial Public Class frmMain
                 Exit Sub
             End Try
             fileName = filePath
-            Dim filePathSplit() As String = fileName.Split("\")
+            Dim filePathSplit() As String = fileName.Split("\"c, "/"c)
             fileTitle = filePathSplit(UBound(filePathSplit))
             Me.Text = ""
             Dim prevString As String = ""
@@ -437,7 +437,7 @@ Partial Public Class frmMain
             If dialogRes = DialogResult.OK Then
                 isSaved = True
                 fileName = baseForm.saveFile.FileName
-                Dim filePathSplit() As String = fileName.Split("\")
+                Dim filePathSplit() As String = fileName.Split("\"c, "/"c)
                 fileTitle = filePathSplit(UBound(filePathSplit))
                 Call saveFile()
             End If
@@ -460,6 +460,7 @@ Partial Public Class frmMain
             Dim toAdd As New sourcePage(rootTab, frmMainBase)
             toAdd.srcBox.Text = srcTemplate
             rootTab.TabPages.Add(toAdd)
+            rootTab.SelectedTab = toAdd
             ' Assigning the template text marked the new file dirty, so the flag is reset and the
             ' tab caption is refreshed without "*".
             toAdd.srcBox.isDirty = False
@@ -540,14 +541,14 @@ Partial Public Class frmMain
         End If
     End Sub
     Public Function getFileTitleFromName(ByVal fullPath As String) As String
-        Dim splitPath() As String = fullPath.Split("\")
+        Dim splitPath() As String = fullPath.Split("\"c, "/"c)
         Return splitPath(UBound(splitPath))
     End Function
     ''' <summary>
     ''' Keeps the trailing "\". A name with no "\" gives "".
     ''' </summary>
     Public Function getPathFromName(ByVal fullPath As String) As String
-        Dim splitPath() As String = fullPath.Split("\")
+        Dim splitPath() As String = fullPath.Split("\"c, "/"c)
         Dim newPath As String = ""
         Dim Counter As Integer
         For Counter = 0 To UBound(splitPath) - 1
@@ -610,7 +611,7 @@ Partial Public Class frmMain
 
 
             Dim currentTerm As String = getCurrentWord()
-            Dim tabCounter As Long
+            Dim tabCounter As Integer
 
             For tabCounter = 0 To tcTextToEdit.TabPages.Count - 1
 

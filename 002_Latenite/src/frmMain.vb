@@ -192,6 +192,123 @@ Partial Public Class frmMain
 
     End Sub
     ''' <summary>
+    ''' Fills the form from the data beside the exe: settings, the Z80 reference, snippets,
+    ''' libraries, templates, include files, tools, the build menus and the help page, then opens
+    ''' one blank file.
+    ''' </summary>
+    Private Sub frmMain_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        loadSettings()
+
+        ' help\z80.txt holds "section" and "subsection" records, each followed by the instruction
+        ' records (name, syntax, info) that belong to them.
+        Dim field As String = "", sections As Integer = 0, subsections As Integer = 0, count As Integer = 0
+        FileOpen(1, Application.StartupPath & "\help\z80.txt", OpenMode.Input)
+        Do While Not EOF(1)
+            Input(1, field)
+            If field = "section" Then
+                ReDim Preserve z80Sections(sections)
+                Input(1, z80Sections(sections))
+                sections += 1
+            ElseIf field = "subsection" Then
+                ReDim Preserve z80Subsections(subsections)
+                Input(1, z80Subsections(subsections).instruction)
+                Input(1, z80Subsections(subsections).info)
+                subsections += 1
+            Else
+                ReDim Preserve z80Instructions(count)
+                z80Instructions(count).instruction = field
+                Input(1, z80Instructions(count).syntax)
+                Input(1, z80Instructions(count).info)
+                z80Instructions(count).section = sections - 1
+                z80Instructions(count).subsection = subsections - 1
+                cmbZ80.Items.Add(field)
+                count += 1
+            End If
+        Loop
+        FileClose(1)
+
+        ' A snippet file holds its title, author and description lines, then the body.
+        Dim x As String = Dir(Application.StartupPath & "\code\snippets\*")
+        count = 0
+        While x <> ""
+            ReDim Preserve codeSnips(count)
+            FileOpen(1, Application.StartupPath & "\code\snippets\" & x, OpenMode.Input)
+            codeSnips(count).title = LineInput(1)
+            codeSnips(count).author = LineInput(1)
+            codeSnips(count).description = LineInput(1)
+            codeSnips(count).body = readToEnd(1)
+            FileClose(1)
+            cmbSelectSnip.Items.Add(codeSnips(count).title)
+            count += 1
+            x = Dir()
+        End While
+
+        ' A library file is named after its library and holds seven fields per routine.
+        x = Dir(Application.StartupPath & "\help\*.lib")
+        count = 0
+        While x <> ""
+            ReDim Preserve libraries(count)
+            libraries(count).name = x.Split(".")(0)
+            FileOpen(1, Application.StartupPath & "\help\" & x, OpenMode.Input)
+            Dim r As Integer = 0
+            Do While Not EOF(1)
+                ReDim Preserve libraries(count).routines(r)
+                With libraries(count).routines(r)
+                    Input(1, .name)
+                    Input(1, .description)
+                    Input(1, .input)
+                    Input(1, .output)
+                    Input(1, .affected)
+                    Input(1, .remarks)
+                    Input(1, .example)
+                End With
+                r += 1
+            Loop
+            FileClose(1)
+            cmbLibrary.Items.Add(libraries(count).name)
+            count += 1
+            x = Dir()
+        End While
+
+        ctxNew.MenuItems.Add(mnuFileNewBlankFile.CloneMenu())
+        ctxNew.MenuItems.Add("-")
+        x = Dir(Application.StartupPath & "\code\templates\*")
+        While x <> ""
+            FileOpen(1, Application.StartupPath & "\code\templates\" & x, OpenMode.Input)
+            Dim template As New newFromTemplateMenu(tcTextToEdit, x.Split(".")(0), readToEnd(1), Me)
+            FileClose(1)
+            mnuFileNew.MenuItems.Add(template)
+            ctxNew.MenuItems.Add(template.CloneMenu())
+            x = Dir()
+        End While
+
+        x = Dir(Application.StartupPath & "\code\includes\*")
+        While x <> ""
+            Dim include As New includeFile(x, Me, mnuCopyIncludes)
+            x = Dir()
+        End While
+
+        x = Dir(Application.StartupPath & "\tools\*")
+        While x <> ""
+            mnuTools.MenuItems.Add(New externalTool(x.Split(".")(0), Application.StartupPath & "\tools\" & x, Me))
+            x = Dir()
+        End While
+
+        reshortcutMenus()
+        axWbHelp.Navigate(Application.StartupPath & "\help\index.htm")
+        mnuFileNewBlankFile.PerformClick()
+    End Sub
+    ''' <summary>
+    ''' Reads the rest of an open file, its lines joined with CRLF.
+    ''' </summary>
+    Private Function readToEnd(ByVal fileNumber As Integer) As String
+        Dim lines As New System.Collections.Generic.List(Of String)
+        Do While Not EOF(fileNumber)
+            lines.Add(LineInput(fileNumber))
+        Loop
+        Return String.Join(vbCrLf, lines)
+    End Function
+    ''' <summary>
     ''' Each style flag is a separate bit and is added at most once, so adding them gives the same
     ''' result as Or. For example, bold (1) plus italic (2) gives 3.
     ''' </summary>

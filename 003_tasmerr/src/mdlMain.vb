@@ -78,7 +78,9 @@ Module mdlMain
                             nColon = InStr(nLineStart, ArrData(CInt(nIndex)), ":")
                             Write(2, Mid(ArrData(CInt(nIndex)), nLineStart, nColon - nLineStart))
                             Write(2, sBuffer(0))
-                            Write(2, Mid(ArrData(CInt(nIndex)), nColon + 2))
+                            ' Write does not escape a double quote, so one in the message becomes an
+                            ' apostrophe.
+                            Write(2, Mid(ArrData(CInt(nIndex)), nColon + 2).Replace("""", "'"))
                         Next
                     End If
                     FileClose(2)  ' close the file
