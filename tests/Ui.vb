@@ -12,17 +12,20 @@ Module Ui
     ''' <summary>The text of every message box answered, in order.</summary>
     Public Seen As New List(Of String)
 
+    Private answering As Timer
+
     ''' <summary>
     ''' Answers the next modal dialogs in turn, pressing the button with each caption. "text|Save"
     ''' first selects text in a list of the dialog that holds it, or else types it as the file name.
+    ''' Answers still waiting from an earlier call are dropped.
     ''' </summary>
     Public Sub Answer(ParamArray answers() As String)
+        If answering IsNot Nothing Then answering.Stop()
         Dim waiting As New Queue(Of String)(answers)
-        Dim timer As New Timer With {.Interval = 50}
-        AddHandler timer.Tick,
+        answering = New Timer With {.Interval = 50}
+        AddHandler answering.Tick,
             Sub()
-                For Each dialog As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                    If waiting.Count = 0 OrElse Not dialog.Visible Then Continue For
+                For Each dialog As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Visible And f.Modal And waiting.Count > 0).ToList()
                     Dim parts() As String = waiting.Peek().Split("|"c)
                     Dim button As Button = dialog.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Text.Replace("&", "") = parts.Last())
                     If button Is Nothing Then Continue For
@@ -35,9 +38,26 @@ Module Ui
                     End If
                     button.PerformClick()
                 Next
-                If waiting.Count = 0 Then timer.Stop()
             End Sub
-        timer.Start()
+        answering.Start()
+    End Sub
+
+    ' A dialog that no answer closes within three seconds is refused with No, Cancel or OK and kept
+    ' as "Unanswered", so that a test whose job breaks fails rather than waits.
+    Private ReadOnly watchdog As New Threading.Timer(AddressOf CloseForgottenDialog, Nothing, 1000, 1000)
+    Private lastDialog As Form
+    Private openSeconds As Integer
+
+    Private Sub CloseForgottenDialog(state As Object)
+        Dim dialog As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Modal)
+        openSeconds = If(dialog Is lastDialog, openSeconds + 1, 0)
+        lastDialog = dialog
+        If dialog IsNot Nothing And openSeconds = 3 Then
+            dialog.BeginInvoke(Sub()
+                                   Seen.Add("Unanswered: " & dialog.Text)
+                                   dialog.Controls.OfType(Of Button)().OrderBy(Function(b) "OK Cancel No".IndexOf(b.Text)).Last().PerformClick()
+                               End Sub)
+        End If
     End Sub
 
     Private Function AllControls(parent As Control) As IEnumerable(Of Control)
@@ -88,7 +108,7 @@ Module Ui
 
     ''' <summary>A new empty folder; its path holds no dash, which the error converters split on.</summary>
     Public Function NewFolder() As String
-        Dim folder As String = Path.Combine(Path.GetTempPath(), "latenitetest" & New Random().Next(100000000))
+        Dim folder As String = Path.Combine(Path.GetTempPath(), "latenitetest" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(folder)
         Return folder
     End Function
