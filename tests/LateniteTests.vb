@@ -57,7 +57,7 @@ Public Class LateniteTests
         Assert.Equal({"Blank File", "-", "Program"}, form.ctxNew.MenuItems.Cast(Of MenuItem)().Select(Function(item) item.Text))
         form.mnuFileNew.MenuItems(2).PerformClick()
         form.ctxNew.MenuItems(2).PerformClick()
-        Assert.Equal(2, form.tcTextToEdit.SelectedIndex)
+        Assert.Equal({False, False, True}, form.tcTextToEdit.TabPages.Cast(Of TabPage)().Select(Function(page) page.Visible))
         For Each page As frmMain.sourcePage In form.tcTextToEdit.TabPages.Cast(Of frmMain.sourcePage)().Skip(1)
             Assert.StartsWith("; New program" & vbCrLf & "start:", page.srcBox.Text)
             Assert.Equal("<new file>", page.Text)

@@ -260,7 +260,6 @@ Partial Public Class frmMain
             baseFrmMain = baseForm
             srcBox = New sourceFile(Me, baseFrmMain)
             baseTab = baseTabControl
-            baseTab.SelectedTab = Me
             Me.Controls.Add(srcBox)
             srcBox.Focus()
         End Sub
