@@ -16,7 +16,8 @@ Module Ui
 
     ''' <summary>
     ''' Answers the next modal dialogs in turn, pressing the button with each caption. "text|Save"
-    ''' first selects text in a list of the dialog that holds it, or else types it as the file name.
+    ''' first selects each text in a list of the dialog that holds it, or else types it as the file
+    ''' name.
     ''' Answers still waiting from an earlier call are dropped.
     ''' </summary>
     Public Sub Answer(ParamArray answers() As String)
@@ -25,17 +26,18 @@ Module Ui
         answering = New Timer With {.Interval = 50}
         AddHandler answering.Tick,
             Sub()
-                For Each dialog As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Visible And f.Modal And waiting.Count > 0).ToList()
+                For Each dialog As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Visible And f.Modal).ToList()
+                    If waiting.Count = 0 Then Exit For
                     Dim parts() As String = waiting.Peek().Split("|"c)
                     Dim button As Button = dialog.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Text.Replace("&", "") = parts.Last())
                     If button Is Nothing Then Continue For
                     waiting.Dequeue()
                     Dim message As FieldInfo = dialog.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
                     If message IsNot Nothing Then Seen.Add(message.GetValue(dialog))
-                    If parts.Length > 1 Then
-                        Dim list As ListBox = AllControls(dialog).OfType(Of ListBox)().FirstOrDefault(Function(l) l.Items.Contains(parts(0)))
-                        If list IsNot Nothing Then list.SelectedItem = parts(0) Else dialog.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = parts(0)
-                    End If
+                    For Each choice As String In parts.Take(parts.Length - 1)
+                        Dim list As ListBox = AllControls(dialog).OfType(Of ListBox)().FirstOrDefault(Function(l) l.Items.Contains(choice))
+                        If list IsNot Nothing Then list.SelectedItem = choice Else dialog.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = choice
+                    Next
                     button.PerformClick()
                 Next
             End Sub

@@ -302,7 +302,7 @@ Partial Public Class frmMain
     ''' Reads the rest of an open file, its lines joined with CRLF.
     ''' </summary>
     Private Function readToEnd(ByVal fileNumber As Integer) As String
-        Dim lines As New System.Collections.Generic.List(Of String)
+        Dim lines As New List(Of String)
         Do While Not EOF(fileNumber)
             lines.Add(LineInput(fileNumber))
         Loop
