@@ -7,7 +7,7 @@ Public Class LateniteBuildTests
     Private ReadOnly folder As String = NewFolder()
     Private ReadOnly form As frmMain = StartLatenite()
 
-    Public Sub New()
+    Shared Sub New()
         ' The build script finds the TASM stand-in on the path, as the README's start command sets it.
         Dim stubs As String = Path.GetFullPath(Path.Combine(Application.StartupPath, "..", "..", "..", "..", "stubs"))
         Environment.SetEnvironmentVariable("PATH", stubs & ":" & Environment.GetEnvironmentVariable("PATH"))

@@ -17,8 +17,7 @@ Module Ui
     ''' <summary>
     ''' Answers the next modal dialogs in turn, pressing the button with each caption. "text|Save"
     ''' first selects each text in a list of the dialog that holds it, or else types it as the file
-    ''' name.
-    ''' Answers still waiting from an earlier call are dropped.
+    ''' name. Answers still waiting from an earlier call are dropped.
     ''' </summary>
     Public Sub Answer(ParamArray answers() As String)
         If answering IsNot Nothing Then answering.Stop()
