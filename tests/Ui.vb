@@ -107,10 +107,14 @@ Module Ui
         End Using
     End Function
 
-    ''' <summary>A new empty folder; its path holds no dash, which the error converters split on.</summary>
+    ''' <summary>
+    ''' A new empty folder, removed when the tests end; its path holds no dash, which the error
+    ''' converters split on.
+    ''' </summary>
     Public Function NewFolder() As String
         Dim folder As String = Path.Combine(Path.GetTempPath(), "latenitetest" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(folder)
+        AddHandler AppDomain.CurrentDomain.DomainUnload, Sub() Directory.Delete(folder, True)
         Return folder
     End Function
 
