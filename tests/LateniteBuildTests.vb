@@ -142,6 +142,12 @@ Public Class LateniteBuildTests
     End Sub
 
     <Fact>
+    Public Sub F5WithNoScriptChosenLeavesShowCommandPromptAsItWas()
+        form.mnuBuildDefault.PerformClick()
+        Assert.True(form.toggleShowCompile.Checked)
+    End Sub
+
+    <Fact>
     Public Sub TheBuildLogCountsListedErrorsAndNegativeOneAndPrintsTheOthers()
         Dim script As String = Path.Combine(Application.StartupPath, "compile", "log.bat")
         File.WriteAllText(script, "#!/bin/sh" & vbLf & "[ -z ""$LOG"" ] || printf '%s' ""$LOG"" > ""$(printf '%s' ""$3"" | tr '\\' '/')/errors.txt""" & vbLf)
@@ -196,6 +202,21 @@ Public Class LateniteBuildTests
         Assert.Equal("x.inc", form.tcTextToEdit.SelectedTab.Text)
         Assert.Equal("skEnter .equ 09h", Editor(form).Text)
         Assert.Equal("main.z80", Pages()(0).Text)
+    End Sub
+
+    <Fact>
+    Public Sub EnterInTheEditorPutsCrLfSoGoToLineSelectsTheTypedLine()
+        Editor(form).Text = "start:"
+        Editor(form).SelectionStart = 6
+        ' Enter reaches the editor as the character message a key press sends.
+        Dim enter As Message = Message.Create(Editor(form).Handle, &H102, New IntPtr(13), IntPtr.Zero)
+        GetType(TextBox).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Editor(form), {enter})
+        Editor(form).SelectedText = "    ret"
+        Assert.Equal("start:" & vbCrLf & "    ret", Editor(form).Text)
+        form.mnuEditGoTo.PerformClick()
+        form.txtLineNumber.Text = "2"
+        form.cmdGoToLine.PerformClick()
+        Assert.Equal("    ret", Editor(form).SelectedText)
     End Sub
 
     <Fact>

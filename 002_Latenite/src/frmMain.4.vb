@@ -368,9 +368,10 @@ Partial Public Class frmMain
         ' does not stop the rest.
         saveSettings()
         Dim tp As Integer
-        For tp = 0 To tcTextToEdit.TabPages.Count - 1
+        For tp = tcTextToEdit.TabPages.Count - 1 To 0 Step -1
             Try
                 Dim activePage As sourcePage = tcTextToEdit.TabPages(tp)
+                tcTextToEdit.SelectedTab = activePage
                 activePage.close()
             Catch
             End Try
@@ -566,7 +567,7 @@ Partial Public Class frmMain
         reshortcutMenus()
         Dim i As Integer
         'note - the last two menu items are always not build buttons
-        For i = 0 To mnuCompile.MenuItems.Count - 1
+        For i = 0 To mnuCompile.MenuItems.Count - 3
             If (mnuCompile.MenuItems(i).Checked) Then
                 mnuCompile.MenuItems(i).PerformClick()
                 Exit For

@@ -370,6 +370,13 @@ Partial Public Class frmMain
             isDirty = True
             Call updateStatus()
         End Sub
+        Private Sub enterPutsCrLf(ByVal sender As Object, ByVal e As KeyPressEventArgs) Handles Me.KeyPress
+            ' Enter puts CRLF, as Windows' TextBox does, so typed lines are counted as loaded ones.
+            If e.KeyChar = vbCr Then
+                Me.SelectedText = vbCrLf
+                e.Handled = True
+            End If
+        End Sub
 
         Public Sub openFile(ByVal filePath As String)
             Try
