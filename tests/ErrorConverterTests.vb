@@ -3,11 +3,14 @@ Public Class ErrorConverterTests
 
     Private ReadOnly folder As String = NewFolder()
 
-    ''' <summary>Converts report with the program and returns the Latenite error file it wrote.</summary>
+    ''' <summary>
+    ''' Converts report with the program and returns the Latenite error file it wrote. The file
+    ''' names hold a dash, as paths may.
+    ''' </summary>
     Private Function Convert(exe As String, report As String) As String
-        File.WriteAllText(Path.Combine(folder, "in.txt"), report)
-        RunTool(exe, "-in.txt -out.txt", folder)
-        Return File.ReadAllText(Path.Combine(folder, "out.txt"))
+        File.WriteAllText(Path.Combine(folder, "in-report.txt"), report)
+        RunTool(exe, "-in-report.txt -out-log.txt", folder)
+        Return File.ReadAllText(Path.Combine(folder, "out-log.txt"))
     End Function
 
     <Fact>
@@ -39,9 +42,9 @@ Public Class ErrorConverterTests
     <Fact>
     Public Sub WlaerrWritesZeroBasedLinesAndKeepsColonsInMessages()
         Dim log As String = Convert("wlaerr.exe",
-            "main.s:12: DIRECTIVE_ERROR: .DB needs ""data""." & vbLf &
+            "main.s:12: DIRECTIVE_ERROR: .DB needs ""data""." & vbLf & vbLf &
             "MAIN: no such file" & vbLf)
-        Assert.Equal("11,""main.s"",""DIRECTIVE_ERROR: .DB needs 'data'."",-1,"""",""MAIN: no such file"",", log)
+        Assert.Equal("11,""main.s"",""DIRECTIVE_ERROR: .DB needs 'data'."",-2,"""","""",-1,"""",""MAIN: no such file"",", log)
     End Sub
 
     <Fact>

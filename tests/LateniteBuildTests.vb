@@ -77,11 +77,11 @@ Public Class LateniteBuildTests
         form.mnuFind.PerformClick()
         form.txtSearchTerm.Text = "lD"
         Dim found As New List(Of Integer)
-        For Each press As Integer In {1, 2, 3}
+        For Each press As Integer In {1, 2, 3, 4}
             form.mnuEditFindNext.PerformClick()
             found.Add(Editor(form).SelectionStart)
         Next
-        Assert.Equal({8, 16, 0}, found)
+        Assert.Equal({0, 8, 16, 0}, found)
         form.txtSearchTerm.Text = "jp"
         Answer("OK")
         form.cmdFindNext.PerformClick()
@@ -202,6 +202,13 @@ Public Class LateniteBuildTests
         Assert.Equal("x.inc", form.tcTextToEdit.SelectedTab.Text)
         Assert.Equal("skEnter .equ 09h", Editor(form).Text)
         Assert.Equal("main.z80", Pages()(0).Text)
+
+        ' A page never saved has no folder, so its parent steps climb to the start of the path.
+        form.tcTextToEdit.SelectedIndex = 1
+        Editor(form).Text = "#include ""..\..\x.inc"""
+        Answer("OK")
+        form.mnuOpenInclude.PerformClick()
+        Assert.StartsWith("Could not find the file", Seen.Last())
     End Sub
 
     <Fact>

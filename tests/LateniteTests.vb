@@ -147,6 +147,8 @@ Public Class LateniteTests
         SetField(form, "settFontColour", Color.FromArgb(255, 200, 0, 0))
         SetField(form, "settFontBackColour", Color.FromArgb(255, 0, 0, 90))
         form.saveSettings()
+        ' A build settings file cut short does not keep the font from loading.
+        File.WriteAllText(Path.Combine(Application.StartupPath, "settings", "build"), """tasm"",")
         Dim restarted As New frmMain()
         restarted.loadSettings()
         Assert.True(restarted.editorFont.Underline And Not restarted.editorFont.Strikeout)

@@ -108,8 +108,7 @@ Module Ui
     End Function
 
     ''' <summary>
-    ''' A new empty folder, removed when the tests end; its path holds no dash, which the error
-    ''' converters split on.
+    ''' A new empty folder, removed when the tests end.
     ''' </summary>
     Public Function NewFolder() As String
         Dim folder As String = Path.Combine(Path.GetTempPath(), "latenitetest" & Guid.NewGuid().ToString("N"))

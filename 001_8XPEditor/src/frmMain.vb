@@ -432,6 +432,10 @@ Public Class frmMain
 
             Next
 
+            iconDC.Dispose()
+            blackBrush.Dispose()
+            whiteBrush.Dispose()
+
         End If
 
     End Sub
@@ -500,9 +504,11 @@ Public Class frmMain
 
         Dim saveFileName As String = sfdSave.FileName
 
-        ' Open the file for writing
+        ' Open the file for writing. Binary mode keeps a longer old file's tail, so the file is
+        ' emptied first.
         Try
 
+            File.Create(saveFileName).Close()
             FileOpen(1, saveFileName, OpenMode.Binary, OpenAccess.Write)
 
         Catch ex As IO.IOException

@@ -391,10 +391,11 @@ Partial Public Class frmMain
         ' A caret at the very end of the text restarts the search from the top.
         If (cutStart < 0 Or cutStart >= getActiveTextBox.Text.Length) Then cutStart = 0
 
-        ' Converts the 0-based caret to InStr's 1-based start and skips one character, so a match
-        ' that is already selected is passed over. A match selected at index 4 starts the next
-        ' search at position 6.
-        cutStart = cutStart + 2
+        ' Converts the 0-based caret to InStr's 1-based start. With a selection it skips one more
+        ' character, so a match that is already selected is passed over. A match selected at
+        ' index 4 starts the next search at position 6, a bare caret at index 0 at position 1.
+        cutStart = cutStart + 1
+        If getActiveTextBox.SelectionLength > 0 Then cutStart = cutStart + 1
 
         ' When no match follows the caret the search wraps to the first occurrence in the file.
         If InStr(cutStart, getActiveTextBox.Text.ToLower(), txtSearchTerm.Text.ToLower()) = 0 Then

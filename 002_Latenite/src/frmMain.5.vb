@@ -573,7 +573,7 @@ Partial Public Class frmMain
         Do While InStr(TASMPath, "\..") <> 0
             startSearch = InStr(TASMPath, "\..") - 1
             ' Walk back from the "\" before ".." to the start of the previous folder name.
-            Do Until startSearch = 0 Or TASMPath.Chars(startSearch - 1) = "\"
+            Do Until startSearch = 0 OrElse TASMPath.Chars(startSearch - 1) = "\"
                 startSearch -= 1
             Loop
             TASMPath = Mid$(TASMPath, 1, startSearch) & Mid$(TASMPath, InStr(TASMPath, "..\") + 3)

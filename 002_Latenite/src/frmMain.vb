@@ -136,8 +136,8 @@ Partial Public Class frmMain
         End Try
     End Sub
     ''' <summary>
-    ''' If a settings file is missing or unreadable, the empty Catch keeps the field defaults
-    ''' declared below.
+    ''' If a settings file is missing or unreadable, the Catch closes it and keeps the field
+    ''' defaults declared below.
     ''' </summary>
     Public Sub loadSettings()
 
@@ -149,6 +149,7 @@ Partial Public Class frmMain
             Input(1, settBuildDisplayBatch)
             FileClose(1)
         Catch
+            FileClose(1)
         End Try
 
         'Then load the font
@@ -170,8 +171,8 @@ Partial Public Class frmMain
             Input(1, tmpUnderline)
             Input(1, tmpStrikeout)
             Input(1, tmpGDICharSet)
-            settFontColour = New Color
-            settFontBackColour = New Color
+            settFontColour = Color.Black
+            settFontBackColour = Color.White
             ' The colours are assigned as soon as they are read, so a failure further down still
             ' leaves them changed.
             Input(1, tmpNum)
@@ -188,6 +189,7 @@ Partial Public Class frmMain
             ' Pages are only refreshed once the whole font file has been read and the font built.
             updateAllPages()
         Catch
+            FileClose(1)
         End Try
 
     End Sub

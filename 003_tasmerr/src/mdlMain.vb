@@ -21,9 +21,10 @@ Module mdlMain
         Else
             Try
 
-                ' Element 0 is whatever precedes the first dash. Fewer than two dashes throws and
-                ' shows the syntax.
-                sParams = Command().Split("-"c)
+                ' Each path follows a dash that starts a word, quoted or not, so a dash inside a path
+                ' stays. Element 0 is whatever precedes the first such dash. Fewer than two throws
+                ' and shows the syntax.
+                sParams = System.Text.RegularExpressions.Regex.Split(" " & Command(), "\s""?-")
                 sTasmInputFile = sParams(1).Replace("""", "").Trim
                 sLneOutputFile = sParams(2).Replace("""", "").Trim
             Catch
@@ -50,13 +51,14 @@ Module mdlMain
                     If Target.StartsWith("tasm: source file open error on ") Then
                         ' source file could not be opened
                         Write(2, -1)
-                        Write(2, Mid(Target, 32))
+                        Write(2, Mid(Target, 33))
                         Write(2, "Source file open error")
                         nErrors = 1
                     Else
                         sCountParts = Target.Split("="c)
-                        ' Val gives 0 for non-numeric text.
-                        nErrors = CLng(Val(sCountParts(1).Trim))
+                        ' The count follows the last "=". Val gives 0 for non-numeric text, and for a
+                        ' report that ends without its count line.
+                        nErrors = CLng(Val(sCountParts(UBound(sCountParts)).Trim))
                         ' Each record is three fields: line, file, message. -2 with an empty file
                         ' marks a message not tied to a source line.
                         Write(2, -2)
@@ -86,6 +88,7 @@ Module mdlMain
                     FileClose(2)  ' close the file
                     Console.WriteLine("Converted!")
                 Catch myException As Exception
+                    FileClose(2)
                     Console.WriteLine("Could not open output file! " & myException.Message)
                 End Try
                 FileClose(1)  ' close the file 

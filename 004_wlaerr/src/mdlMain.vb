@@ -16,8 +16,9 @@ Module mdlMain
 
             Try
 
-                ' The paths are taken from the second and third dash-separated parts.
-                d = Command.Split("-"c)
+                ' The paths are taken from the second and third parts, split at each dash that
+                ' starts a word, quoted or not, so a dash inside a path stays.
+                d = System.Text.RegularExpressions.Regex.Split(" " & Command(), "\s""?-")
                 sIn = d(1).Replace("""", "").Trim
                 sout = d(2).Replace("""", "").Trim
 
@@ -70,9 +71,9 @@ Module mdlMain
                     reg = False
                 Else
 
-                    ' Before the end marker every line is parsed as an error. After it, only lines
-                    ' containing a colon are.
-                    If reg = True Or InStr(line, ":") > 0 Then
+                    ' Only lines containing a colon are parsed as errors, before the end marker and
+                    ' after it. Any other line, such as a blank one, is a note.
+                    If InStr(line, ":") > 0 Then
 
                         l = line.Split(":"c)
                         err = ""
