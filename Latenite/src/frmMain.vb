@@ -1,4 +1,5 @@
 Option Explicit On 
+Imports System.Windows.Forms
 
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form

@@ -1,5 +1,0 @@
-Imports System.Windows.Forms
-Partial Public Class frmMain
-    Inherits System.Windows.Forms.Form
-
-End Class
