@@ -3,10 +3,10 @@ Partial Public Class frmMain
 
     Friend WithEvents tpSnips As System.Windows.Forms.TabPage
     Friend WithEvents axWbHelp As AxSHDocVw.AxWebBrowser
-    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents pnlBrowser As System.Windows.Forms.Panel
     Friend WithEvents mnuOpenInclude As System.Windows.Forms.MenuItem
     Friend WithEvents mnuCopyIncludes As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem2 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuFileSep1 As System.Windows.Forms.MenuItem
     Friend WithEvents mnuJumpLabel As System.Windows.Forms.MenuItem
     Friend WithEvents mnuLookupRoutine As System.Windows.Forms.MenuItem
     Friend WithEvents mnuLookupInstruction As System.Windows.Forms.MenuItem

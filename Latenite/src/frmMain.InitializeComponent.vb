@@ -15,7 +15,7 @@ Partial Public Class frmMain
         Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(frmMain))
         Me.tcMain = New System.Windows.Forms.TabControl
         Me.tpEditor = New System.Windows.Forms.TabPage
-        Me.Panel1 = New System.Windows.Forms.Panel
+        Me.pnlEditor = New System.Windows.Forms.Panel
         Me.tcTextToEdit = New System.Windows.Forms.TabControl
         Me.spltHelp = New System.Windows.Forms.Splitter
         Me.pnlHelp = New System.Windows.Forms.Panel
@@ -35,7 +35,7 @@ Partial Public Class frmMain
         Me.cmbLibRoutine = New System.Windows.Forms.ComboBox
         Me.cmbLibrary = New System.Windows.Forms.ComboBox
         Me.ilIcons = New System.Windows.Forms.ImageList(Me.components)
-        Me.Splitter1 = New System.Windows.Forms.Splitter
+        Me.spltOutput = New System.Windows.Forms.Splitter
         Me.tcOutput = New System.Windows.Forms.TabControl
         Me.tpOutput = New System.Windows.Forms.TabPage
         Me.txtOutput = New System.Windows.Forms.TextBox
@@ -58,24 +58,24 @@ Partial Public Class frmMain
         Me.mnuFile = New System.Windows.Forms.MenuItem
         Me.mnuFileNew = New System.Windows.Forms.MenuItem
         Me.mnuFileNewBlankFile = New System.Windows.Forms.MenuItem
-        Me.MenuItem1 = New System.Windows.Forms.MenuItem
+        Me.mnuFileNewSep0 = New System.Windows.Forms.MenuItem
         Me.mnuFileOpen = New System.Windows.Forms.MenuItem
         Me.mnuFileClose = New System.Windows.Forms.MenuItem
-        Me.MenuItem7 = New System.Windows.Forms.MenuItem
+        Me.mnuFileSep0 = New System.Windows.Forms.MenuItem
         Me.mnuFileSave = New System.Windows.Forms.MenuItem
         Me.mnuFileSaveAs = New System.Windows.Forms.MenuItem
         Me.mnuFileSaveAll = New System.Windows.Forms.MenuItem
-        Me.MenuItem2 = New System.Windows.Forms.MenuItem
+        Me.mnuFileSep1 = New System.Windows.Forms.MenuItem
         Me.mnuCopyIncludes = New System.Windows.Forms.MenuItem
         Me.mnuEdit = New System.Windows.Forms.MenuItem
         Me.mnuEditUndo = New System.Windows.Forms.MenuItem
-        Me.MenuItem3 = New System.Windows.Forms.MenuItem
+        Me.mnuEditSep0 = New System.Windows.Forms.MenuItem
         Me.mnuCut = New System.Windows.Forms.MenuItem
         Me.mnuCopy = New System.Windows.Forms.MenuItem
         Me.mnuPaste = New System.Windows.Forms.MenuItem
-        Me.MenuItem8 = New System.Windows.Forms.MenuItem
+        Me.mnuEditSep1 = New System.Windows.Forms.MenuItem
         Me.mnuSelectAll = New System.Windows.Forms.MenuItem
-        Me.MenuItem10 = New System.Windows.Forms.MenuItem
+        Me.mnuEditSep2 = New System.Windows.Forms.MenuItem
         Me.mnuEditFind = New System.Windows.Forms.MenuItem
         Me.mnuFind = New System.Windows.Forms.MenuItem
         Me.mnuEditFindNext = New System.Windows.Forms.MenuItem
@@ -111,11 +111,11 @@ Partial Public Class frmMain
         Me.mnuLookupRoutine = New System.Windows.Forms.MenuItem
         Me.mnuJumpLabel = New System.Windows.Forms.MenuItem
         Me.mnuOpenInclude = New System.Windows.Forms.MenuItem
-        Me.Panel2 = New System.Windows.Forms.Panel
+        Me.pnlBrowser = New System.Windows.Forms.Panel
         Me.axWbHelp = New AxSHDocVw.AxWebBrowser
         Me.tcMain.SuspendLayout()
         Me.tpEditor.SuspendLayout()
-        Me.Panel1.SuspendLayout()
+        Me.pnlEditor.SuspendLayout()
         Me.pnlHelp.SuspendLayout()
         Me.tcHelp.SuspendLayout()
         Me.tpZ80.SuspendLayout()
@@ -129,7 +129,7 @@ Partial Public Class frmMain
         Me.pnlGoTo.SuspendLayout()
         Me.pnlFind.SuspendLayout()
         Me.tpHelp.SuspendLayout()
-        Me.Panel2.SuspendLayout()
+        Me.pnlBrowser.SuspendLayout()
         CType(Me.axWbHelp, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
@@ -149,8 +149,8 @@ Partial Public Class frmMain
         '
         'tpEditor
         '
-        Me.tpEditor.Controls.Add(Me.Panel1)
-        Me.tpEditor.Controls.Add(Me.Splitter1)
+        Me.tpEditor.Controls.Add(Me.pnlEditor)
+        Me.tpEditor.Controls.Add(Me.spltOutput)
         Me.tpEditor.Controls.Add(Me.tcOutput)
         Me.tpEditor.ImageIndex = 8
         Me.tpEditor.Location = New System.Drawing.Point(24, 4)
@@ -159,16 +159,16 @@ Partial Public Class frmMain
         Me.tpEditor.TabIndex = 0
         Me.tpEditor.Text = "Editor"
         '
-        'Panel1
+        'pnlEditor
         '
-        Me.Panel1.Controls.Add(Me.tcTextToEdit)
-        Me.Panel1.Controls.Add(Me.spltHelp)
-        Me.Panel1.Controls.Add(Me.pnlHelp)
-        Me.Panel1.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.Panel1.Location = New System.Drawing.Point(0, 0)
-        Me.Panel1.Name = "Panel1"
-        Me.Panel1.Size = New System.Drawing.Size(636, 258)
-        Me.Panel1.TabIndex = 4
+        Me.pnlEditor.Controls.Add(Me.tcTextToEdit)
+        Me.pnlEditor.Controls.Add(Me.spltHelp)
+        Me.pnlEditor.Controls.Add(Me.pnlHelp)
+        Me.pnlEditor.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.pnlEditor.Location = New System.Drawing.Point(0, 0)
+        Me.pnlEditor.Name = "pnlEditor"
+        Me.pnlEditor.Size = New System.Drawing.Size(636, 258)
+        Me.pnlEditor.TabIndex = 4
         '
         'tcTextToEdit
         '
@@ -375,14 +375,14 @@ Partial Public Class frmMain
         Me.ilIcons.ImageStream = CType(resources.GetObject("ilIcons.ImageStream"), System.Windows.Forms.ImageListStreamer)
         Me.ilIcons.TransparentColor = System.Drawing.Color.Magenta
         '
-        'Splitter1
+        'spltOutput
         '
-        Me.Splitter1.Dock = System.Windows.Forms.DockStyle.Bottom
-        Me.Splitter1.Location = New System.Drawing.Point(0, 258)
-        Me.Splitter1.Name = "Splitter1"
-        Me.Splitter1.Size = New System.Drawing.Size(636, 3)
-        Me.Splitter1.TabIndex = 6
-        Me.Splitter1.TabStop = False
+        Me.spltOutput.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.spltOutput.Location = New System.Drawing.Point(0, 258)
+        Me.spltOutput.Name = "spltOutput"
+        Me.spltOutput.Size = New System.Drawing.Size(636, 3)
+        Me.spltOutput.TabIndex = 6
+        Me.spltOutput.TabStop = False
         '
         'tcOutput
         '
@@ -562,7 +562,7 @@ Partial Public Class frmMain
         '
         'tpHelp
         '
-        Me.tpHelp.Controls.Add(Me.Panel2)
+        Me.tpHelp.Controls.Add(Me.pnlBrowser)
         Me.tpHelp.DockPadding.All = 3
         Me.tpHelp.ImageIndex = 11
         Me.tpHelp.Location = New System.Drawing.Point(24, 4)
@@ -578,13 +578,13 @@ Partial Public Class frmMain
         'mnuFile
         '
         Me.mnuFile.Index = 0
-        Me.mnuFile.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuFileNew, Me.mnuFileOpen, Me.mnuFileClose, Me.MenuItem7, Me.mnuFileSave, Me.mnuFileSaveAs, Me.mnuFileSaveAll, Me.MenuItem2, Me.mnuCopyIncludes})
+        Me.mnuFile.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuFileNew, Me.mnuFileOpen, Me.mnuFileClose, Me.mnuFileSep0, Me.mnuFileSave, Me.mnuFileSaveAs, Me.mnuFileSaveAll, Me.mnuFileSep1, Me.mnuCopyIncludes})
         Me.mnuFile.Text = "&File"
         '
         'mnuFileNew
         '
         Me.mnuFileNew.Index = 0
-        Me.mnuFileNew.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuFileNewBlankFile, Me.MenuItem1})
+        Me.mnuFileNew.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuFileNewBlankFile, Me.mnuFileNewSep0})
         Me.mnuFileNew.Text = "&New"
         '
         'mnuFileNewBlankFile
@@ -593,10 +593,10 @@ Partial Public Class frmMain
         Me.mnuFileNewBlankFile.Shortcut = System.Windows.Forms.Shortcut.CtrlN
         Me.mnuFileNewBlankFile.Text = "Blank File"
         '
-        'MenuItem1
+        'mnuFileNewSep0
         '
-        Me.MenuItem1.Index = 1
-        Me.MenuItem1.Text = "-"
+        Me.mnuFileNewSep0.Index = 1
+        Me.mnuFileNewSep0.Text = "-"
         '
         'mnuFileOpen
         '
@@ -610,10 +610,10 @@ Partial Public Class frmMain
         Me.mnuFileClose.Shortcut = System.Windows.Forms.Shortcut.CtrlW
         Me.mnuFileClose.Text = "&Close"
         '
-        'MenuItem7
+        'mnuFileSep0
         '
-        Me.MenuItem7.Index = 3
-        Me.MenuItem7.Text = "-"
+        Me.mnuFileSep0.Index = 3
+        Me.mnuFileSep0.Text = "-"
         '
         'mnuFileSave
         '
@@ -633,10 +633,10 @@ Partial Public Class frmMain
         Me.mnuFileSaveAll.Shortcut = System.Windows.Forms.Shortcut.CtrlShiftS
         Me.mnuFileSaveAll.Text = "Save A&ll"
         '
-        'MenuItem2
+        'mnuFileSep1
         '
-        Me.MenuItem2.Index = 7
-        Me.MenuItem2.Text = "-"
+        Me.mnuFileSep1.Index = 7
+        Me.mnuFileSep1.Text = "-"
         '
         'mnuCopyIncludes
         '
@@ -646,7 +646,7 @@ Partial Public Class frmMain
         'mnuEdit
         '
         Me.mnuEdit.Index = 1
-        Me.mnuEdit.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuEditUndo, Me.MenuItem3, Me.mnuCut, Me.mnuCopy, Me.mnuPaste, Me.MenuItem8, Me.mnuSelectAll, Me.MenuItem10, Me.mnuEditFind, Me.mnuEditGoTo, Me.mnuEditSep3, Me.mnuSetEditorFont, Me.mnuSetForeColour, Me.mnuSetBackColour})
+        Me.mnuEdit.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuEditUndo, Me.mnuEditSep0, Me.mnuCut, Me.mnuCopy, Me.mnuPaste, Me.mnuEditSep1, Me.mnuSelectAll, Me.mnuEditSep2, Me.mnuEditFind, Me.mnuEditGoTo, Me.mnuEditSep3, Me.mnuSetEditorFont, Me.mnuSetForeColour, Me.mnuSetBackColour})
         Me.mnuEdit.Text = "&Edit"
         '
         'mnuEditUndo
@@ -655,10 +655,10 @@ Partial Public Class frmMain
         Me.mnuEditUndo.Shortcut = System.Windows.Forms.Shortcut.CtrlZ
         Me.mnuEditUndo.Text = "&Undo"
         '
-        'MenuItem3
+        'mnuEditSep0
         '
-        Me.MenuItem3.Index = 1
-        Me.MenuItem3.Text = "-"
+        Me.mnuEditSep0.Index = 1
+        Me.mnuEditSep0.Text = "-"
         '
         'mnuCut
         '
@@ -675,10 +675,10 @@ Partial Public Class frmMain
         Me.mnuPaste.Index = 4
         Me.mnuPaste.Text = "&Paste"
         '
-        'MenuItem8
+        'mnuEditSep1
         '
-        Me.MenuItem8.Index = 5
-        Me.MenuItem8.Text = "-"
+        Me.mnuEditSep1.Index = 5
+        Me.mnuEditSep1.Text = "-"
         '
         'mnuSelectAll
         '
@@ -686,10 +686,10 @@ Partial Public Class frmMain
         Me.mnuSelectAll.Shortcut = System.Windows.Forms.Shortcut.CtrlA
         Me.mnuSelectAll.Text = "Select &All"
         '
-        'MenuItem10
+        'mnuEditSep2
         '
-        Me.MenuItem10.Index = 7
-        Me.MenuItem10.Text = "-"
+        Me.mnuEditSep2.Index = 7
+        Me.mnuEditSep2.Text = "-"
         '
         'mnuEditFind
         '
@@ -880,14 +880,14 @@ Partial Public Class frmMain
         Me.mnuOpenInclude.Index = 3
         Me.mnuOpenInclude.Text = "&Open this Include File"
         '
-        'Panel2
+        'pnlBrowser
         '
-        Me.Panel2.Controls.Add(Me.axWbHelp)
-        Me.Panel2.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.Panel2.Location = New System.Drawing.Point(3, 3)
-        Me.Panel2.Name = "Panel2"
-        Me.Panel2.Size = New System.Drawing.Size(630, 383)
-        Me.Panel2.TabIndex = 3
+        Me.pnlBrowser.Controls.Add(Me.axWbHelp)
+        Me.pnlBrowser.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.pnlBrowser.Location = New System.Drawing.Point(3, 3)
+        Me.pnlBrowser.Name = "pnlBrowser"
+        Me.pnlBrowser.Size = New System.Drawing.Size(630, 383)
+        Me.pnlBrowser.TabIndex = 3
         '
         'axWbHelp
         '
@@ -912,7 +912,7 @@ Partial Public Class frmMain
         Me.Text = "Latenite Z80 Editor"
         Me.tcMain.ResumeLayout(False)
         Me.tpEditor.ResumeLayout(False)
-        Me.Panel1.ResumeLayout(False)
+        Me.pnlEditor.ResumeLayout(False)
         Me.pnlHelp.ResumeLayout(False)
         Me.tcHelp.ResumeLayout(False)
         Me.tpZ80.ResumeLayout(False)
@@ -926,7 +926,7 @@ Partial Public Class frmMain
         Me.pnlGoTo.ResumeLayout(False)
         Me.pnlFind.ResumeLayout(False)
         Me.tpHelp.ResumeLayout(False)
-        Me.Panel2.ResumeLayout(False)
+        Me.pnlBrowser.ResumeLayout(False)
         CType(Me.axWbHelp, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
 

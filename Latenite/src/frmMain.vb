@@ -19,8 +19,8 @@ Partial Public Class frmMain
 
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents tpEditor As System.Windows.Forms.TabPage
-    Friend WithEvents MenuItem1 As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem7 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuFileNewSep0 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuFileSep0 As System.Windows.Forms.MenuItem
     Friend WithEvents toggleShowCompile As New MenuItem("Show command prompt")
     Friend WithEvents mnuTools As System.Windows.Forms.MenuItem
     Friend WithEvents mnuEdit As System.Windows.Forms.MenuItem
@@ -32,7 +32,7 @@ Partial Public Class frmMain
     Friend WithEvents mnuFileSaveAll As System.Windows.Forms.MenuItem
     Friend WithEvents mnuCompile As System.Windows.Forms.MenuItem
     Friend WithEvents mnuFile As System.Windows.Forms.MenuItem
-    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents pnlEditor As System.Windows.Forms.Panel
     Friend WithEvents tcTextToEdit As System.Windows.Forms.TabControl
     Friend WithEvents mnuFileOpen As System.Windows.Forms.MenuItem
     Friend WithEvents mnuFileClose As System.Windows.Forms.MenuItem
@@ -46,7 +46,7 @@ Partial Public Class frmMain
     Friend WithEvents rtbZ80 As System.Windows.Forms.RichTextBox
     Friend WithEvents cmbZ80 As System.Windows.Forms.ComboBox
     Friend WithEvents tcOutput As System.Windows.Forms.TabControl
-    Friend WithEvents Splitter1 As System.Windows.Forms.Splitter
+    Friend WithEvents spltOutput As System.Windows.Forms.Splitter
     Friend WithEvents tpOutput As System.Windows.Forms.TabPage
     Friend WithEvents tpErrors As System.Windows.Forms.TabPage
     Friend WithEvents txtOutput As System.Windows.Forms.TextBox
@@ -70,14 +70,14 @@ Partial Public Class frmMain
     Friend WithEvents txtLineNumber As System.Windows.Forms.TextBox
     Friend WithEvents tpHelp As System.Windows.Forms.TabPage
     Friend WithEvents mnuEditUndo As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem3 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuEditSep0 As System.Windows.Forms.MenuItem
     Friend WithEvents mnuCut As System.Windows.Forms.MenuItem
     Friend WithEvents mnuCopy As System.Windows.Forms.MenuItem
     Friend WithEvents mnuPaste As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem8 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuEditSep1 As System.Windows.Forms.MenuItem
     Friend WithEvents mnuSelectAll As System.Windows.Forms.MenuItem
     Friend WithEvents pnlGoTo As System.Windows.Forms.Panel
-    Friend WithEvents MenuItem10 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuEditSep2 As System.Windows.Forms.MenuItem
     Friend WithEvents mnuEditFind As System.Windows.Forms.MenuItem
     Friend WithEvents mnuEditGoTo As System.Windows.Forms.MenuItem
     Friend WithEvents mnuEditFindNext As System.Windows.Forms.MenuItem
