@@ -34,19 +34,19 @@ Partial Public Class frmMain
             End Try
         End While
 
-        Dim x As String
+        Dim fileName As String
         Dim mnu As compileButton
 
-        x = Dir(Application.StartupPath & "\compile\" & "*.bat")
-        While x <> ""
+        fileName = Dir(Application.StartupPath & "\compile\" & "*.bat")
+        While fileName <> ""
             ' The menu caption is the text before the first dot, so "z80.asm.bat" shows as "z80".
-            Dim defaultbuild = x.Split(".")
-            mnu = New compileButton(tcTextToEdit, defaultbuild(0), Application.StartupPath & "\compile\" & x, txtOutput, lvErrors, tpErrors, tcOutput)
+            Dim nameParts = fileName.Split(".")
+            mnu = New compileButton(tcTextToEdit, nameParts(0), Application.StartupPath & "\compile\" & fileName, txtOutput, lvErrors, tpErrors, tcOutput)
             mnuCompile.MenuItems.Add(mnu)
             ' A MenuItem can belong to only one menu, so the context menu gets clones of each
             ' item.
             ctxBuild.MenuItems.Add(mnu.CloneMenu())
-            x = Dir()
+            fileName = Dir()
         End While
 
         ' The separator and the display toggle are always appended after the scripts, so the last
@@ -198,10 +198,9 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' Runs on every mouse press, not only double clicks, and looks up whatever text is selected at
-    ''' that moment.
+    ''' Looks up whatever text is selected when the mouse is pressed.
     ''' </summary>
-    Private Sub rtbZ80_DoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles rtbZ80.MouseDown
+    Private Sub rtbZ80_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles rtbZ80.MouseDown
         If rtbZ80.SelectionLength > 0 Then
             lookupZ80(rtbZ80.SelectedText.Trim)
         End If
@@ -330,12 +329,12 @@ Partial Public Class frmMain
 
     Public Sub highlightLine(ByVal textBoxToHighlight As TextBox, ByVal lineToHighlight As Long)
         Try
-            Dim strCursorPosition As Integer = 1
+            Dim cursorPosition As Integer = 1
             Dim tmpCurLine As Integer
             For tmpCurLine = 2 To lineToHighlight
-                strCursorPosition = InStr(strCursorPosition, textBoxToHighlight.Text, vbCrLf) + 2
+                cursorPosition = InStr(cursorPosition, textBoxToHighlight.Text, vbCrLf) + 2
             Next
-            textBoxToHighlight.SelectionStart = strCursorPosition - 1
+            textBoxToHighlight.SelectionStart = cursorPosition - 1
             ' Lines is 0-based while lineToHighlight is 1-based. An out-of-range line throws after
             ' SelectionStart is set, so the caret may move with nothing selected or scrolled.
             textBoxToHighlight.SelectionLength = textBoxToHighlight.Lines(lineToHighlight - 1).Length
@@ -353,8 +352,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub txtLineNumber_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtLineNumber.KeyPress
-        ' 13 is the carriage return sent by Enter.
-        If (Asc(e.KeyChar) = 13) Then
+        If e.KeyChar = vbCr Then
             cmdGoToLine.PerformClick()
         End If
     End Sub
@@ -439,7 +437,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub txtSearchTerm_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtSearchTerm.KeyPress
-        If (Asc(e.KeyChar) = 13) Then
+        If e.KeyChar = vbCr Then
             cmdFindNext.PerformClick()
         End If
     End Sub

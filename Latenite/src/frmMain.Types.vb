@@ -53,21 +53,21 @@ Partial Public Class frmMain
             Dim activeFile As sourceFile
             activeFile = baseForm.getActiveTextBox
             Dim splitFileTitle() As String = activeFile.fileTitle.Split(".")
-            Dim batchLocation As String
+            Dim commandLine As String
             ' The tool runs from its own folder.
             ChDir(baseForm.getPathFromName(shellPath))
-            batchLocation = """" & shellPath & """ "
+            commandLine = """" & shellPath & """ "
             ' An unsaved file gives no arguments. Otherwise, for "C:\src\game.z80" the tool gets
             ' "C:\src\game.z80" "game.z80" "game" "C:\src\", where the third is the text before
             ' the first dot.
             If activeFile.isSaved Then
-                batchLocation &= """" & activeFile.fileName & """ "
-                batchLocation &= """" & activeFile.fileTitle & """ "
-                batchLocation &= """" & splitFileTitle(0) & """ "
-                batchLocation &= """" & Mid$(activeFile.fileName, 1, Len(activeFile.fileName) - Len(activeFile.fileTitle)) & """ "
+                commandLine &= """" & activeFile.fileName & """ "
+                commandLine &= """" & activeFile.fileTitle & """ "
+                commandLine &= """" & splitFileTitle(0) & """ "
+                commandLine &= """" & Mid$(activeFile.fileName, 1, Len(activeFile.fileName) - Len(activeFile.fileTitle)) & """ "
             End If
             Try
-                Call Shell(batchLocation, showIt)
+                Call Shell(commandLine, showIt)
             Catch
                 MsgBox("There was an error trying to run the external tool.", MsgBoxStyle.Exclamation)
             End Try
@@ -153,7 +153,6 @@ Partial Public Class frmMain
                     addOutput("Setting base location '" & baseLoc & "'")
                     ' The batch runs with the source file's folder as the working directory.
                     ChDir(baseLoc)
-                    Dim splitTitle() As String = activeFile.fileTitle.Split(".")
                     ' Seed the log with one error record, so a batch that never writes its own log
                     ' still counts as one failed build with this message shown.
                     FileOpen(1, Application.StartupPath & "\compile\errors.txt", OpenMode.Output)
@@ -162,17 +161,17 @@ Partial Public Class frmMain
                     ' Arguments reach the batch file as %1 = file title (unquoted, hence the 8.3
                     ' check), %2 = name without extension, %3 = quoted compile folder under the
                     ' startup path.
-                    Dim batchJob As String = """" & batchLoc & """ " & activeFile.fileTitle & " " & splitTitle(0) & " """ & Application.StartupPath & "\compile"""
+                    Dim batchJob As String = """" & batchLoc & """ " & activeFile.fileTitle & " " & splitFileTitle(0) & " """ & Application.StartupPath & "\compile"""
                     addOutput("Running batch job '" & batchJob & "'")
-                    Dim isPopoutWindow As AppWinStyle
+                    Dim windowStyle As AppWinStyle
                     If baseForm.settBuildDisplayBatch = True Then
-                        isPopoutWindow = AppWinStyle.NormalFocus
+                        windowStyle = AppWinStyle.NormalFocus
                     Else
-                        isPopoutWindow = AppWinStyle.Hide
+                        windowStyle = AppWinStyle.Hide
                     End If
                     ' Waits for the batch to exit, so the log below is read only after the build
                     ' has finished.
-                    Call Shell(batchJob, isPopoutWindow, True)
+                    Call Shell(batchJob, windowStyle, True)
                     addOutput("Build process complete!")
 
                     ' Now, lets read the error stream if any:
@@ -186,7 +185,7 @@ Partial Public Class frmMain
                     Dim lineNumberString As String
                     Dim sourceFile As String
                     Dim errorDescription As String
-                    Dim errorCode As Long
+                    Dim errorCount As Long
                     Try
 
                         ' The log holds records of three fields (line, source file, description),
@@ -199,10 +198,10 @@ Partial Public Class frmMain
                             Input(1, errorDescription)
                             If CDbl(lineNumberString) >= 0 Then
                                 addError(CDbl(lineNumberString), sourceFile, errorDescription)
-                                errorCode += 1
+                                errorCount += 1
                             Else
                                 If Val(lineNumberString) = -1 Then
-                                    errorCode += 1
+                                    errorCount += 1
                                 End If
                                 addOutput(errorDescription)
                             End If
@@ -211,13 +210,13 @@ Partial Public Class frmMain
                         addOutput("Error parsing error log.")
                     End Try
                     FileClose(1)
-                    Dim errorText As String = "Build failed! (" & errorCode.ToString & " error"
+                    Dim errorText As String = "Build failed! (" & errorCount.ToString & " error"
                     ' Only a count of exactly 1 keeps the singular "error".
-                    If errorCode <> 1 Then
+                    If errorCount <> 1 Then
                         errorText &= "s"
                     End If
                     errorText &= ")."
-                    If errorCode > 0 Then
+                    If errorCount > 0 Then
                         MsgBox(errorText, MsgBoxStyle.Exclamation)
                     Else
                         Beep()
@@ -530,7 +529,7 @@ Partial Public Class frmMain
         line = line.Trim
         ' The include path is the text between the first pair of double quotes, resolved against
         ' the active file's folder. Example: "../inc/x.inc" in C:\src\a.z80 gives C:\inc\x.inc.
-        Dim splitLine() As String = line.Split(Chr(34))
+        Dim splitLine() As String = line.Split(ControlChars.Quote)
         If UBound(splitLine) < 1 Then
             Exit Sub
         End If

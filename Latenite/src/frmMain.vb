@@ -165,12 +165,8 @@ Partial Public Class frmMain
             Input(1, tmpItalic)
             Input(1, tmpname)
             Input(1, tmpSize)
-            ' The fifth field in the file is strikeout, so it lands in tmpUnderline and the sixth
-            ' lands in tmpStrikeout. The call at 194 passes them in swapped order, so each value
-            ' reaches the matching getFontStyle parameter. Changing one side without the other
-            ' turns underline into strikeout.
-            Input(1, tmpUnderline)
             Input(1, tmpStrikeout)
+            Input(1, tmpUnderline)
             Input(1, tmpGDICharSet)
             settFontColour = Color.Black
             settFontBackColour = Color.White
@@ -185,7 +181,7 @@ Partial Public Class frmMain
 
 
             ' Size was saved in points, so GraphicsUnit.Point is needed to restore the same size.
-            editorFont = New Font(tmpname, tmpSize, getFontStyle(tmpBold, tmpItalic, tmpStrikeout, tmpUnderline), GraphicsUnit.Point, tmpGDICharSet)
+            editorFont = New Font(tmpname, tmpSize, getFontStyle(tmpBold, tmpItalic, tmpUnderline, tmpStrikeout), GraphicsUnit.Point, tmpGDICharSet)
 
             ' Pages are only refreshed once the whole font file has been read and the font built.
             updateAllPages()
@@ -231,11 +227,11 @@ Partial Public Class frmMain
         FileClose(1)
 
         ' A snippet file holds its title, author and description lines, then the body.
-        Dim x As String = Dir(Application.StartupPath & "\code\snippets\*")
+        Dim fileName As String = Dir(Application.StartupPath & "\code\snippets\*")
         count = 0
-        While x <> ""
+        While fileName <> ""
             ReDim Preserve codeSnips(count)
-            FileOpen(1, Application.StartupPath & "\code\snippets\" & x, OpenMode.Input)
+            FileOpen(1, Application.StartupPath & "\code\snippets\" & fileName, OpenMode.Input)
             codeSnips(count).title = LineInput(1)
             codeSnips(count).author = LineInput(1)
             codeSnips(count).description = LineInput(1)
@@ -243,16 +239,16 @@ Partial Public Class frmMain
             FileClose(1)
             cmbSelectSnip.Items.Add(codeSnips(count).title)
             count += 1
-            x = Dir()
+            fileName = Dir()
         End While
 
         ' A library file is named after its library and holds seven fields per routine.
-        x = Dir(Application.StartupPath & "\help\*.lib")
+        fileName = Dir(Application.StartupPath & "\help\*.lib")
         count = 0
-        While x <> ""
+        While fileName <> ""
             ReDim Preserve libraries(count)
-            libraries(count).name = x.Split(".")(0)
-            FileOpen(1, Application.StartupPath & "\help\" & x, OpenMode.Input)
+            libraries(count).name = fileName.Split(".")(0)
+            FileOpen(1, Application.StartupPath & "\help\" & fileName, OpenMode.Input)
             Dim r As Integer = 0
             Do While Not EOF(1)
                 ReDim Preserve libraries(count).routines(r)
@@ -270,31 +266,31 @@ Partial Public Class frmMain
             FileClose(1)
             cmbLibrary.Items.Add(libraries(count).name)
             count += 1
-            x = Dir()
+            fileName = Dir()
         End While
 
         ctxNew.MenuItems.Add(mnuFileNewBlankFile.CloneMenu())
         ctxNew.MenuItems.Add("-")
-        x = Dir(Application.StartupPath & "\code\templates\*")
-        While x <> ""
-            FileOpen(1, Application.StartupPath & "\code\templates\" & x, OpenMode.Input)
-            Dim template As New newFromTemplateMenu(tcTextToEdit, x.Split(".")(0), readToEnd(1), Me)
+        fileName = Dir(Application.StartupPath & "\code\templates\*")
+        While fileName <> ""
+            FileOpen(1, Application.StartupPath & "\code\templates\" & fileName, OpenMode.Input)
+            Dim template As New newFromTemplateMenu(tcTextToEdit, fileName.Split(".")(0), readToEnd(1), Me)
             FileClose(1)
             mnuFileNew.MenuItems.Add(template)
             ctxNew.MenuItems.Add(template.CloneMenu())
-            x = Dir()
+            fileName = Dir()
         End While
 
-        x = Dir(Application.StartupPath & "\code\includes\*")
-        While x <> ""
-            Dim include As New includeFile(x, Me, mnuCopyIncludes)
-            x = Dir()
+        fileName = Dir(Application.StartupPath & "\code\includes\*")
+        While fileName <> ""
+            Dim include As New includeFile(fileName, Me, mnuCopyIncludes)
+            fileName = Dir()
         End While
 
-        x = Dir(Application.StartupPath & "\tools\*")
-        While x <> ""
-            mnuTools.MenuItems.Add(New externalTool(x.Split(".")(0), Application.StartupPath & "\tools\" & x, Me))
-            x = Dir()
+        fileName = Dir(Application.StartupPath & "\tools\*")
+        While fileName <> ""
+            mnuTools.MenuItems.Add(New externalTool(fileName.Split(".")(0), Application.StartupPath & "\tools\" & fileName, Me))
+            fileName = Dir()
         End While
 
         reshortcutMenus()
