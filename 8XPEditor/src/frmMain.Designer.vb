@@ -30,13 +30,13 @@ Partial Class frmMain
     Friend WithEvents mnuAbout As System.Windows.Forms.MenuItem
     Friend WithEvents tpFileDetails As System.Windows.Forms.TabPage
     Friend WithEvents ckLocked As System.Windows.Forms.CheckBox
-    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents lblFileDescription As System.Windows.Forms.Label
     Friend WithEvents txtFileDescription As System.Windows.Forms.TextBox
     Friend WithEvents lblProgName As System.Windows.Forms.Label
     Friend WithEvents txtProgName As System.Windows.Forms.TextBox
     Friend WithEvents txtFileSize As System.Windows.Forms.TextBox
-    Friend WithEvents Label2 As System.Windows.Forms.Label
-    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents lblFileSize As System.Windows.Forms.Label
+    Friend WithEvents lblProgType As System.Windows.Forms.Label
     Friend WithEvents txtProgType As System.Windows.Forms.TextBox
     Friend WithEvents tpShellOptions As System.Windows.Forms.TabPage
     Friend WithEvents pnlProgIcon As System.Windows.Forms.Panel
@@ -44,10 +44,10 @@ Partial Class frmMain
     Friend WithEvents picIconBorder As System.Windows.Forms.PictureBox
     Friend WithEvents lblProgIcon As System.Windows.Forms.Label
     Friend WithEvents tcPages As System.Windows.Forms.TabControl
-    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents lblProgCap As System.Windows.Forms.Label
     Friend WithEvents txtProgCap As System.Windows.Forms.TextBox
     Friend WithEvents tpHelp As System.Windows.Forms.TabPage
-    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents lblWarning As System.Windows.Forms.Label
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container
         Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(frmMain))
@@ -63,16 +63,16 @@ Partial Class frmMain
         Me.tmrRefresh = New System.Windows.Forms.Timer(Me.components)
         Me.tpFileDetails = New System.Windows.Forms.TabPage
         Me.ckLocked = New System.Windows.Forms.CheckBox
-        Me.Label1 = New System.Windows.Forms.Label
+        Me.lblFileDescription = New System.Windows.Forms.Label
         Me.txtFileDescription = New System.Windows.Forms.TextBox
         Me.lblProgName = New System.Windows.Forms.Label
         Me.txtProgName = New System.Windows.Forms.TextBox
         Me.txtFileSize = New System.Windows.Forms.TextBox
-        Me.Label2 = New System.Windows.Forms.Label
-        Me.Label3 = New System.Windows.Forms.Label
+        Me.lblFileSize = New System.Windows.Forms.Label
+        Me.lblProgType = New System.Windows.Forms.Label
         Me.txtProgType = New System.Windows.Forms.TextBox
         Me.tpShellOptions = New System.Windows.Forms.TabPage
-        Me.Label4 = New System.Windows.Forms.Label
+        Me.lblProgCap = New System.Windows.Forms.Label
         Me.txtProgCap = New System.Windows.Forms.TextBox
         Me.pnlProgIcon = New System.Windows.Forms.Panel
         Me.picProgIcon = New System.Windows.Forms.PictureBox
@@ -80,7 +80,7 @@ Partial Class frmMain
         Me.lblProgIcon = New System.Windows.Forms.Label
         Me.tcPages = New System.Windows.Forms.TabControl
         Me.tpHelp = New System.Windows.Forms.TabPage
-        Me.Label6 = New System.Windows.Forms.Label
+        Me.lblWarning = New System.Windows.Forms.Label
         Me.tpFileDetails.SuspendLayout()
         Me.tpShellOptions.SuspendLayout()
         Me.pnlProgIcon.SuspendLayout()
@@ -142,13 +142,13 @@ Partial Class frmMain
         'tpFileDetails
         '
         Me.tpFileDetails.Controls.Add(Me.ckLocked)
-        Me.tpFileDetails.Controls.Add(Me.Label1)
+        Me.tpFileDetails.Controls.Add(Me.lblFileDescription)
         Me.tpFileDetails.Controls.Add(Me.txtFileDescription)
         Me.tpFileDetails.Controls.Add(Me.lblProgName)
         Me.tpFileDetails.Controls.Add(Me.txtProgName)
         Me.tpFileDetails.Controls.Add(Me.txtFileSize)
-        Me.tpFileDetails.Controls.Add(Me.Label2)
-        Me.tpFileDetails.Controls.Add(Me.Label3)
+        Me.tpFileDetails.Controls.Add(Me.lblFileSize)
+        Me.tpFileDetails.Controls.Add(Me.lblProgType)
         Me.tpFileDetails.Controls.Add(Me.txtProgType)
         Me.tpFileDetails.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.tpFileDetails.Location = New System.Drawing.Point(4, 22)
@@ -166,14 +166,14 @@ Partial Class frmMain
         Me.ckLocked.TabIndex = 14
         Me.ckLocked.Text = "Locked Program:"
         '
-        'Label1
+        'lblFileDescription
         '
-        Me.Label1.Location = New System.Drawing.Point(8, 40)
-        Me.Label1.Name = "Label1"
-        Me.Label1.Size = New System.Drawing.Size(96, 21)
-        Me.Label1.TabIndex = 13
-        Me.Label1.Text = "File description:"
-        Me.Label1.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.lblFileDescription.Location = New System.Drawing.Point(8, 40)
+        Me.lblFileDescription.Name = "lblFileDescription"
+        Me.lblFileDescription.Size = New System.Drawing.Size(96, 21)
+        Me.lblFileDescription.TabIndex = 13
+        Me.lblFileDescription.Text = "File description:"
+        Me.lblFileDescription.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'txtFileDescription
         '
@@ -212,23 +212,23 @@ Partial Class frmMain
         Me.txtFileSize.TabIndex = 9
         Me.txtFileSize.Text = ""
         '
-        'Label2
+        'lblFileSize
         '
-        Me.Label2.Location = New System.Drawing.Point(8, 72)
-        Me.Label2.Name = "Label2"
-        Me.Label2.Size = New System.Drawing.Size(96, 21)
-        Me.Label2.TabIndex = 12
-        Me.Label2.Text = "Program size:"
-        Me.Label2.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.lblFileSize.Location = New System.Drawing.Point(8, 72)
+        Me.lblFileSize.Name = "lblFileSize"
+        Me.lblFileSize.Size = New System.Drawing.Size(96, 21)
+        Me.lblFileSize.TabIndex = 12
+        Me.lblFileSize.Text = "Program size:"
+        Me.lblFileSize.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'Label3
+        'lblProgType
         '
-        Me.Label3.Location = New System.Drawing.Point(8, 104)
-        Me.Label3.Name = "Label3"
-        Me.Label3.Size = New System.Drawing.Size(96, 21)
-        Me.Label3.TabIndex = 11
-        Me.Label3.Text = "Program type:"
-        Me.Label3.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.lblProgType.Location = New System.Drawing.Point(8, 104)
+        Me.lblProgType.Name = "lblProgType"
+        Me.lblProgType.Size = New System.Drawing.Size(96, 21)
+        Me.lblProgType.TabIndex = 11
+        Me.lblProgType.Text = "Program type:"
+        Me.lblProgType.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'txtProgType
         '
@@ -242,7 +242,7 @@ Partial Class frmMain
         '
         'tpShellOptions
         '
-        Me.tpShellOptions.Controls.Add(Me.Label4)
+        Me.tpShellOptions.Controls.Add(Me.lblProgCap)
         Me.tpShellOptions.Controls.Add(Me.txtProgCap)
         Me.tpShellOptions.Controls.Add(Me.pnlProgIcon)
         Me.tpShellOptions.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -252,14 +252,14 @@ Partial Class frmMain
         Me.tpShellOptions.TabIndex = 1
         Me.tpShellOptions.Text = "Shell Options"
         '
-        'Label4
+        'lblProgCap
         '
-        Me.Label4.Location = New System.Drawing.Point(8, 8)
-        Me.Label4.Name = "Label4"
-        Me.Label4.Size = New System.Drawing.Size(96, 21)
-        Me.Label4.TabIndex = 18
-        Me.Label4.Text = "Program caption:"
-        Me.Label4.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.lblProgCap.Location = New System.Drawing.Point(8, 8)
+        Me.lblProgCap.Name = "lblProgCap"
+        Me.lblProgCap.Size = New System.Drawing.Size(96, 21)
+        Me.lblProgCap.TabIndex = 18
+        Me.lblProgCap.Text = "Program caption:"
+        Me.lblProgCap.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'txtProgCap
         '
@@ -323,19 +323,19 @@ Partial Class frmMain
         '
         'tpHelp
         '
-        Me.tpHelp.Controls.Add(Me.Label6)
+        Me.tpHelp.Controls.Add(Me.lblWarning)
         Me.tpHelp.Location = New System.Drawing.Point(4, 22)
         Me.tpHelp.Name = "tpHelp"
         Me.tpHelp.Size = New System.Drawing.Size(338, 185)
         Me.tpHelp.TabIndex = 2
         Me.tpHelp.Text = "Warning"
         '
-        'Label6
+        'lblWarning
         '
-        Me.Label6.Location = New System.Drawing.Point(8, 16)
-        Me.Label6.Name = "Label6"
-        Me.Label6.Size = New System.Drawing.Size(320, 168)
-        Me.Label6.TabIndex = 0
+        Me.lblWarning.Location = New System.Drawing.Point(8, 16)
+        Me.lblWarning.Name = "lblWarning"
+        Me.lblWarning.Size = New System.Drawing.Size(320, 168)
+        Me.lblWarning.TabIndex = 0
         '
         'frmMain
         '

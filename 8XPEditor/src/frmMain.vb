@@ -70,7 +70,7 @@ Public Class frmMain
     ' Load a file
     Private Sub frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        Label6.Text = strWarning
+        lblWarning.Text = strWarning
 
         Dim strFileName As String
 
