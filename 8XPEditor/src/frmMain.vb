@@ -23,7 +23,7 @@ Public Class frmMain
     ''' This value indexes fileTypes, so the FILE_TYPE_* constants must stay 0 to 3 in that order.
     ''' </summary>
     Dim curFileType As Integer
-    Dim curFileCaption As String
+    Dim curFileComment As String
 
     Dim curFileData() As Byte
     Dim curFileSize As Integer
@@ -78,10 +78,10 @@ Public Class frmMain
 
         If Not Command() = "" Then
 
-            openReturn = MsgBoxResult.Ok
+            openReturn = DialogResult.OK
             ' Quotes are stripped so a quoted path with spaces can be opened. A command-line file
             ' skips the dialog and counts as an OK result.
-            strFileName = Command.Replace("" & Chr(34) & "", "")
+            strFileName = Command.Replace(ControlChars.Quote, "")
 
         Else
 
@@ -90,12 +90,12 @@ Public Class frmMain
 
         End If
 
-        If openReturn = MsgBoxResult.Ok Then
+        If openReturn = DialogResult.OK Then
 
             If loadTI8Xfile(strFileName) Then
 
                 txtProgName.Text = curFileName
-                txtFileDescription.Text = curFileCaption
+                txtFileDescription.Text = curFileComment
                 txtFileSize.Text = curFileSize & " bytes"
                 txtProgType.Text = fileTypes(curFileType)
 
@@ -213,14 +213,14 @@ Public Class frmMain
 
             Loop Until counter = 11
 
-            curFileCaption = ""
+            curFileComment = ""
 
             ' The comment field is a fixed 42 bytes, and zero bytes are dropped from the shown
             ' text.
             For counter = 1 To 42
 
                 FileGet(1, tempByte)
-                If Not tempByte = 0 Then curFileCaption = curFileCaption & Chr(tempByte)
+                If Not tempByte = 0 Then curFileComment = curFileComment & Chr(tempByte)
 
             Next
 
@@ -248,14 +248,14 @@ Public Class frmMain
             Dim lsb As Integer
 
             FileGet(1, tempByte)
-            msb = CInt(tempByte)
+            lsb = tempByte
 
             FileGet(1, tempByte)
-            lsb = CInt(tempByte)
+            msb = tempByte
 
             ' The first size byte is the low-order one, and the var length counts the 2-byte
             ' program length field too. For example, bytes 46 and 1 give 46 + 1 * 256 - 2 = 300.
-            curFileSize = msb + (lsb * 256) - 2
+            curFileSize = lsb + (msb * 256) - 2
 
             For counter = 1 To 2 : FileGet(1, tempByte) : Next
 
@@ -358,25 +358,25 @@ Public Class frmMain
 
         For currentRow = 0 To 14
 
-            Dim varX As Integer
+            Dim firstColumn As Integer
 
             ' Two bytes per row. The first gives columns 0-7 from bit 7 down, and the second gives
             ' columns 8-14 from bits 7 to 1. This is the inverse of the packing in mnuSave.
-            For varX = 0 To 14 Step 8
+            For firstColumn = 0 To 14 Step 8
 
                 currentByte = curFileData(iconPointer)
 
-                Dim loopForVal As Integer = 7
+                Dim lastBit As Integer = 7
 
-                If varX = 8 Then loopForVal = 6
+                If firstColumn = 8 Then lastBit = 6
 
-                For counter = 0 To loopForVal
+                For counter = 0 To lastBit
 
                     Dim currentBit As Boolean = False
 
                     If currentByte And Math.Pow(2, 7 - counter) Then currentBit = True
 
-                    curFileIcon(varX + counter, currentRow) = currentBit
+                    curFileIcon(firstColumn + counter, currentRow) = currentBit
 
                 Next
 
@@ -530,21 +530,21 @@ Public Class frmMain
             ' &H8002, stored as bytes &H80 and &H02.
             For counter = 0 To 14
 
-                Dim tempByteMsb As Integer = 0
+                Dim rowBits As Integer = 0
                 Dim curIndex As Integer = 0
 
                 For curIndex = 0 To 14
 
                     If curFileIcon(curIndex, counter) = True Then
 
-                        tempByteMsb = tempByteMsb + Math.Pow(2, 15 - curIndex)
+                        rowBits = rowBits + Math.Pow(2, 15 - curIndex)
 
                     End If
 
                 Next
 
-                curFileData(byteCounter + 1) = tempByteMsb Mod 256
-                curFileData(byteCounter) = tempByteMsb \ 256
+                curFileData(byteCounter + 1) = rowBits Mod 256
+                curFileData(byteCounter) = rowBits \ 256
 
                 byteCounter = byteCounter + 2
 
@@ -563,7 +563,7 @@ Public Class frmMain
         ' field that loadTI8Xfile reads.
         tempComment = Mid(tempComment, 1, 41)
 
-        Do Until Not tempComment.Length() <> 41
+        Do Until tempComment.Length() = 41
             tempComment = tempComment & Chr(0)
         Loop
 
@@ -572,10 +572,10 @@ Public Class frmMain
         ' Write the program
         Dim tempProgramData As String = ""
 
-        Dim varZ As Long
-        For varZ = 0 To UBound(curFileData)
+        Dim byteIndex As Long
+        For byteIndex = 0 To UBound(curFileData)
 
-            tempProgramData = tempProgramData & Chr(curFileData(varZ))
+            tempProgramData = tempProgramData & Chr(curFileData(byteIndex))
 
         Next
 
@@ -583,7 +583,7 @@ Public Class frmMain
 
         ' The lock byte plus the name is padded with zeros to 9 bytes. txtProgName allows at most
         ' 8 characters.
-        Do Until Not tempProgramVar.Length() <> 9
+        Do Until tempProgramVar.Length() = 9
             tempProgramVar = tempProgramVar & Chr(0)
         Loop
 
@@ -603,10 +603,10 @@ Public Class frmMain
 
         Dim tempChecksumLong As Long = 0
 
-        For varZ = 0 To tempVarBlock.Length - 1
+        For byteIndex = 0 To tempVarBlock.Length - 1
             ' 16-bit checksum: the sum of every var-block byte, wrapped at 65536 and written low
             ' byte first. For example, a sum of 70000 is stored as 4464, i.e. bytes 112 and 17.
-            tempChecksumLong = ((tempChecksumLong + Asc(tempVarBlock.Chars(varZ))) Mod &H10000)
+            tempChecksumLong = ((tempChecksumLong + Asc(tempVarBlock.Chars(byteIndex))) Mod &H10000)
         Next
 
         FilePut(1, Chr(tempChecksumLong Mod 256) & Chr(tempChecksumLong \ 256), , False)
@@ -672,7 +672,7 @@ Public Class frmMain
 
         ' Overwrites the existing caption bytes in place up to their zero terminator, so the data
         ' length never changes. Shorter text is padded with spaces.
-        Do Until Not curFileData(counter + shellOffset) <> 0
+        Do Until curFileData(counter + shellOffset) = 0
             curFileData(counter + shellOffset) = Asc(tempString.Chars(counter))
             counter = counter + 1
         Loop
