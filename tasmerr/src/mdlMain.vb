@@ -43,8 +43,8 @@ Module mdlMain
                     While Not (EOF(1) Or Target.StartsWith("tasm: Number of errors = ") Or Target.StartsWith("tasm: source file open error on "))
                         Target = LineInput(1)
                         nLines += 1
-                        ReDim Preserve ArrData(CInt(nLines))
-                        ArrData(CInt(nLines)) = Target
+                        ReDim Preserve ArrData(nLines)
+                        ArrData(nLines) = Target
                     End While
                     ' process
                     nErrors = 0
@@ -67,22 +67,22 @@ Module mdlMain
                         ' Indexes 0 to 2 and the last two lines read, including the count line at
                         ' nLines, are not treated as error lines.
                         For nIndex = 3 To nLines - 2
-                            sBuffer = ArrData(CInt(nIndex)).Split(" "c)
+                            sBuffer = ArrData(nIndex).Split(" "c)
                             If sBuffer(0).StartsWith("tasm:") Then
                                 ' This is a different error. Add to IDE and end this.
                                 Write(2, -2)
                                 Write(2, "")
-                                Write(2, ArrData(CInt(nIndex)))
+                                Write(2, ArrData(nIndex))
                                 Exit For
                             End If
 
-                            nLineStart = InStr(ArrData(CInt(nIndex)), " line ") + 6
-                            nColon = InStr(nLineStart, ArrData(CInt(nIndex)), ":")
-                            Write(2, Mid(ArrData(CInt(nIndex)), nLineStart, nColon - nLineStart))
+                            nLineStart = InStr(ArrData(nIndex), " line ") + 6
+                            nColon = InStr(nLineStart, ArrData(nIndex), ":")
+                            Write(2, Mid(ArrData(nIndex), nLineStart, nColon - nLineStart))
                             Write(2, sBuffer(0))
                             ' Write does not escape a double quote, so one in the message becomes an
                             ' apostrophe.
-                            Write(2, Mid(ArrData(CInt(nIndex)), nColon + 2).Replace("""", "'"))
+                            Write(2, Mid(ArrData(nIndex), nColon + 2).Replace("""", "'"))
                         Next
                     End If
                     FileClose(2)  ' close the file
