@@ -5,7 +5,7 @@ Module mdlMain
         Console.WriteLine("wlaerr - WLA-DX Error File to Latenite Error File Convertor")
         Console.WriteLine("-----------------------------------------------------------")
 
-        Dim d() As String
+        Dim params() As String
 
         Dim sIn As String = ""
         Dim sout As String = ""
@@ -18,9 +18,9 @@ Module mdlMain
 
                 ' The paths are taken from the second and third parts, split at each dash that
                 ' starts a word, quoted or not, so a dash inside a path stays.
-                d = System.Text.RegularExpressions.Regex.Split(" " & Command(), "\s""?-")
-                sIn = d(1).Replace("""", "").Trim
-                sout = d(2).Replace("""", "").Trim
+                params = System.Text.RegularExpressions.Regex.Split(" " & Command(), "\s""?-")
+                sIn = params(1).Replace("""", "").Trim
+                sout = params(2).Replace("""", "").Trim
 
             Catch
 
@@ -53,58 +53,58 @@ Module mdlMain
 
             End Try
 
-            Dim reg As Boolean = True
+            Dim beforeEndMarker As Boolean = True
 
-            Dim l() As String
+            Dim fields() As String
 
             Dim line As String
-            Dim err As String
+            Dim message As String
             Dim i As Integer
-            Dim s As Integer
-            Dim f As Boolean
+            Dim messageStart As Integer
+            Dim firstField As Boolean
 
             While Not EOF(1)
 
                 line = LineInput(1)
 
                 If line.StartsWith("~END_OF_WLA_ERRORS~") Then
-                    reg = False
+                    beforeEndMarker = False
                 Else
 
                     ' Only lines containing a colon are parsed as errors, before the end marker and
                     ' after it. Any other line, such as a blank one, is a note.
                     If InStr(line, ":") > 0 Then
 
-                        l = line.Split(":"c)
-                        err = ""
+                        fields = line.Split(":"c)
+                        message = ""
 
-                        s = 2
+                        messageStart = 2
 
-                        If reg = False Then s = 3
+                        If beforeEndMarker = False Then messageStart = 3
 
-                        f = True
+                        firstField = True
 
                         ' Rejoins the message fields so colons inside the message survive the
                         ' split.
-                        For i = s To UBound(l)
+                        For i = messageStart To UBound(fields)
 
-                            If f = True Then
-                                f = False
+                            If firstField = True Then
+                                firstField = False
                             Else
-                                err = err & ":"
+                                message = message & ":"
                             End If
 
-                            err = err & l(i)
+                            message = message & fields(i)
                         Next
 
-                        If UBound(l) = 1 Then
+                        If UBound(fields) = 1 Then
                             ' Write quotes string fields, so double quotes become apostrophes.
-                            Write(2, -1, "", (l(0) & ":" & l(1)).Replace("""", "'"))
+                            Write(2, -1, "", (fields(0) & ":" & fields(1)).Replace("""", "'"))
                         Else
                             ' Converts to a zero-based line number.
-                            Write(2, CDbl(l(s - 1)) - 1)
-                            Write(2, l(s - 2))
-                            Write(2, err.Replace("""", "'").Trim)
+                            Write(2, CDbl(fields(messageStart - 1)) - 1)
+                            Write(2, fields(messageStart - 2))
+                            Write(2, message.Replace("""", "'").Trim)
                         End If
 
                     Else
